@@ -35,7 +35,7 @@ Module modPSR
                 dlgFLE.InitialDirectory = strFLE
             Else
                 dlgFLE.InitialDirectory = GetDIR(strFLE)
-                dlgFLE.FileName = Mid(strFLE, Len(GetDIR(strFLE)) + 2)
+                dlgFLE.FileName = Mid(strFLE, Len(dlgFLE.InitialDirectory) + 2)
             End If
             If Not dlgFLE.ShowDialog() = DialogResult.OK Then
                 Return False
