@@ -69,7 +69,7 @@ Public Class frmMAIN
     ''' clsPSR indexes these as 0 file not found, 1 write error, 2 read error, 3 done, so keep the
     ''' order.
     ''' </summary>
-    Private Sub frmDOOM_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmMAIN_Load(sender As Object, e As EventArgs) Handles Me.Load
         strCCD = "Shift_JIS"
         strMSG(0) = "が見つかりません"
         strMSG(1) = "書き込みエラー"
