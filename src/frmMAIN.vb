@@ -20,32 +20,28 @@ Public Class frmMAIN
     ''' </summary>
     Private Sub btnDIRi_Click(sender As Object, e As EventArgs) Handles btnDIRi.Click
         Dim strDIR As String = ""
-        Dim txtBOX(1) As TextBox
-        txtBOX(0) = txtDIRi
-        txtBOX(1) = txtFLEi
-        If Not txtBOX(0).Text = "" Then
-            strDIR = txtBOX(0).Text
+        If Not txtDIRi.Text = "" Then
+            strDIR = txtDIRi.Text
         Else
             strDIR = strPATH
         End If
         If DIR_DLG(strDIR) Then
-            txtBOX(0).Text = strDIR
-            If txtBOX(1).Text = "" Then
-                txtBOX(1).Text = strDIR & "\newdata.mc"
+            txtDIRi.Text = strDIR
+            If txtFLEi.Text = "" Then
+                txtFLEi.Text = strDIR & "\newdata.mc"
             End If
         End If
     End Sub
 
     Private Sub btnFLEi_Click(sender As Object, e As EventArgs) Handles btnFLEi.Click
         Dim strDIR As String = ""
-        Dim txtBOX As TextBox = txtFLEi
-        If Not txtBOX.Text = "" Then
-            strDIR = txtBOX.Text
+        If Not txtFLEi.Text = "" Then
+            strDIR = txtFLEi.Text
         Else
             strDIR = strPATH
         End If
         If FILE_DLG(False, strDIR) Then
-            txtBOX.Text = strDIR
+            txtFLEi.Text = strDIR
         End If
     End Sub
 
