@@ -69,7 +69,6 @@ Public Class clsPSR
     Private Function ReadSCR(intNO As Integer) As Byte()
         Dim intCNT As Integer
         Dim strTRF As String = ""
-        Dim bytDAT(3) As Byte
         Dim bytRSLT(5999) As Byte
         If TxtRead(frmMAIN.txtDIRi.Text & "\score" & Format(intNO, "00") & ".txt", strTRF) Then
             strTRF = Replace(strTRF, vbCrLf, "")
